@@ -77,8 +77,11 @@ Public Module 試験共通
         subWait()
     End Sub
 
+    '   試験DBへの SQL（接続文字列は設定ファイルから）
     Public Function fncSQL(ByVal strSQL As String, ByVal ParamArray objPrm() As Object) As Object
-        Using cnn As New NpgsqlConnection(gobjCommDB.Xml初期設定.Xmlオラクル)
+        Dim objCommDB As New clsCommDB.clsCommDB With {.mstrPATH = Application.StartupPath}
+        objCommDB.pfc共通開始()
+        Using cnn As New NpgsqlConnection(objCommDB.Xml初期設定.Xmlオラクル)
             cnn.Open()
             Using cmd As NpgsqlCommand = cls共通処理.fncDbCommand(cnn, strSQL, objPrm)
                 Return cmd.ExecuteScalar()
