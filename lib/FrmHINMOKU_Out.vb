@@ -57,6 +57,10 @@ Namespace FrmHINMOKU_Out
             AddHandler mbtn出力.Click, AddressOf sub品目_出力
         End Sub
 
+        Public Shadows Function ShowDialog() As DialogResult
+            Return fncShowDialog(Me)
+        End Function
+
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             mblnOutFlag = False
             mbtn出力.Visible = (mintInMode = 1)

@@ -71,6 +71,33 @@ Namespace cls共通処理
 
 #End Region
 
+#Region "fncShowDialog"
+
+        '***********************************************************************
+        '機能      :ダイアログを開き、閉じたら元の画面のフォーカスを戻す
+        '
+        '備考      :Windows はダイアログやメッセージが閉じるとフォーカスを元の項目に
+        '          :戻すが、Mono は戻さない。開く前と閉じた後にここで戻す
+        '***********************************************************************
+        Public Function fncShowDialog(ByVal frmDialog As Form) As DialogResult
+            Dim ctlFocus As Control = Nothing
+            For Each frm As Form In Application.OpenForms
+                If frm IsNot frmDialog AndAlso frm.Visible AndAlso Not frm.Modal Then
+                    ctlFocus = frm.ActiveControl
+                End If
+            Next
+            If ctlFocus IsNot Nothing Then
+                ctlFocus.Focus()
+            End If
+            fncShowDialog = frmDialog.ShowDialog()
+            If ctlFocus IsNot Nothing Then
+                ctlFocus.FindForm().Activate()
+                ctlFocus.Focus()
+            End If
+        End Function
+
+#End Region
+
 #Region "fncDbCommand"
 
         '***********************************************************************

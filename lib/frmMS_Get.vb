@@ -60,7 +60,7 @@ Namespace cls共通処理
         Public Shadows Function ShowDialog() As DialogResult
             mblnOutFlag = False
             subMaster_Read()
-            Return MyBase.ShowDialog()
+            Return fncShowDialog(Me)
         End Function
 
 #End Region

@@ -27,7 +27,7 @@ Namespace cls共通処理
             mtxtPassWord.Text = ""
             mintPassWord = 0
             Me.ActiveControl = mtxtPassWord
-            Return MyBase.ShowDialog()
+            Return fncShowDialog(Me)
         End Function
 
         Private Sub subPassWord_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)

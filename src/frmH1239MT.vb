@@ -619,7 +619,7 @@ Public Class frmH1239MT
         ElseIf e.KeyCode = Keys.Home Then
             Dim intTag As Int32
             ' A control with no Tag converts to 0, which selects entry 0 (master 14).
-            ' subHome_Key_Down has no case for 14, so Home then does nothing.
+            ' subHome_Key_Down then opens the staff lookup.
             intTag = CInt(Me.ActiveControl.Tag)
             If mudt項目Data(intTag).mintHome > 0 Then
                 subHome_Key_Down(intTag)
@@ -669,7 +669,7 @@ Public Class frmH1239MT
                     sb検索ByMasterGet(intTag)
                 End If
 
-            Case 5
+            Case 5, 14
                 sb検索ByMasterGet(intTag)
         End Select
 
