@@ -47,9 +47,10 @@ case "${1:-}" in
     install
     dotnet build tests/H1239MT.Tests.vbproj -c Release -v q -nologo || exit 1
     OUT=tests/bin/Release/net48
+    cp src/INI/初期設定.xml "$OUT/INI/"   # the tests' runs write it back at each F1
     sed -i 's/Database=h1239mt</Database=h1239mt_test</' "$OUT/INI/初期設定.xml"
     db_start h1239mt_test fresh
-    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$OUT/xunit.console.exe" "$OUT/H1239MT.Tests.dll" \
+    timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$OUT/xunit.console.exe" "$OUT/H1239MT.Tests.dll" \
       -noshadow -parallel none -xml "$OUT/results.xml"
     rc=$?
     db_stop

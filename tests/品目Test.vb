@@ -96,14 +96,11 @@ Public Class 品目Test
 
     <Fact>
     Public Sub 変更は有効でない項目を登録済みの値のままにする()
-        Dim strFile As String = Application.StartupPath & "\INI\初期設定.xml"
-        Dim strOrg As String = File.ReadAllText(strFile, System.Text.Encoding.GetEncoding("Shift_JIS"))
         sub品目作成(207, "レベル外")
         Try
             '   端末・担当者とも Level 2：画面定義の Level 1 の項目は有効でない
-            File.WriteAllText(strFile, strOrg.Replace("<Xml端末Level>1<", "<Xml端末Level>2<"), System.Text.Encoding.GetEncoding("Shift_JIS"))
             fncSQL("UPDATE tanto SET level = 2 WHERE cd = 1")
-            Dim frm As frmH1239MT = fnc起動()
+            Dim frm As frmH1239MT = fnc起動("Xml端末Level=2")
             subInput(frm, "NnsTxtCD", "207")
             subInput(frm, "NnsTxtNM", "書き換え")
             subFkey(frm, 12)
@@ -111,7 +108,6 @@ Public Class 品目Test
             subFkey(frm, 1)
         Finally
             fncSQL("UPDATE tanto SET level = 1 WHERE cd = 1")
-            File.WriteAllText(strFile, strOrg, System.Text.Encoding.GetEncoding("Shift_JIS"))
         End Try
     End Sub
 

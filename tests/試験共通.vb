@@ -13,8 +13,24 @@ Public Module 試験共通
     Public mlstDialog As New Queue(Of Action(Of Form))  'ほかのダイアログを開いた順に操作する
     Private WithEvents mtmrAnswer As New Timer With {.Interval = 200}
 
-    '   プログラムを起動して Shown まで進める（終了で外された共有オブジェクトは作り直す）
-    Public Function fnc起動() As frmH1239MT
+    Public ReadOnly mstr設定File As String = Application.StartupPath & "\INI\初期設定.xml"
+    Private Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
+    Private mstr設定Org As String
+
+    '   プログラムを起動して Shown まで進める。設定は元の設定に str設定（"Xml担当者=0;..."）を
+    '   変えて書く（Nothing の時は前回の終了で書かれたまま）。起動中のダイアログは先に積んでおく
+    Public Function fnc起動(Optional ByVal str設定 As String = "") As frmH1239MT
+        If mstr設定Org Is Nothing Then
+            mstr設定Org = File.ReadAllText(mstr設定File, Shift_JIS)
+        End If
+        If str設定 IsNot Nothing Then
+            Dim strXml As String = mstr設定Org
+            For Each strPair As String In str設定.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim strKV() As String = strPair.Split("="c)
+                strXml = Text.RegularExpressions.Regex.Replace(strXml, "<" & strKV(0) & ">[^<]*<", "<" & strKV(0) & ">" & strKV(1) & "<")
+            Next
+            File.WriteAllText(mstr設定File, strXml, Shift_JIS)
+        End If
         If gobjCommDB Is Nothing Then
             gobjCommDB = New clsCommDB.clsCommDB
             gobjTanto = New cls共通処理.clsTANTO
@@ -24,15 +40,42 @@ Public Module 試験共通
             gobjBUMON = New cls共通処理.clsBUMON
         End If
         mlstMsg.Clear()
-        mlstDialog.Clear()
         mintAnswer = DialogResult.Yes
         mtmrAnswer.Start()
         Dim frm As New frmH1239MT
         frm.Show()
         frm.Activate()
         subWait()
+        Dim dtmEnd As Date = Now.AddSeconds(10)
+        Do While mlstDialog.Count > 0 And Now < dtmEnd
+            subWait(100)
+        Loop
+        subWait()
+        mlstDialog.Clear()
         Return frm
     End Function
+
+    '   検索ダイアログで lngCD の行を選んで Enter
+    Public Sub sub選択(ByVal lngCD As Int64)
+        mlstDialog.Enqueue(Sub(frm)
+                               Dim lst As ListView = frm.Controls.OfType(Of ListView)().First()
+                               lst.Items.Cast(Of ListViewItem)().First(Function(itm) itm.Text = lngCD.ToString).Selected = True
+                               subKey("Return")
+                           End Sub)
+    End Sub
+
+    '   パスワードダイアログに入れて Enter
+    Public Sub subパスワード(ByVal strPassWord As String)
+        mlstDialog.Enqueue(Sub(frm)
+                               frm.Controls.OfType(Of TextBox)().First().Text = strPassWord
+                               subKey("Return")
+                           End Sub)
+    End Sub
+
+    '   X のキー入力（人の操作と同じ経路）
+    Public Sub subKey(ByVal strKey As String)
+        Process.Start("xdotool", "key " & strKey).WaitForExit()
+    End Sub
 
     Public Sub subWait(Optional ByVal intMs As Int32 = 300)
         Dim dtmEnd As Date = Now.AddMilliseconds(intMs)
@@ -51,7 +94,11 @@ Public Module 試験共通
                                 Reflection.BindingFlags.Instance).GetValue(frm))
                     frm.DialogResult = mintAnswer
                 ElseIf mlstDialog.Count > 0 Then
-                    mlstDialog.Dequeue()(frm)
+                    Try
+                        mlstDialog.Dequeue()(frm)
+                    Catch ex As Exception
+                        frm.DialogResult = DialogResult.Cancel
+                    End Try
                 End If
                 Exit For
             End If

@@ -24,10 +24,7 @@ Public Class 起動Test
 
     <Fact>
     Public Sub 終了で設定ファイルに担当者が5桁で書き戻される()
-        Dim strFile As String = Application.StartupPath & "\INI\初期設定.xml"
-        Dim strOrg As String = File.ReadAllText(strFile, System.Text.Encoding.GetEncoding("Shift_JIS"))
-        File.WriteAllText(strFile, strOrg.Replace("<Xml担当者>00001<", "<Xml担当者>1<"), System.Text.Encoding.GetEncoding("Shift_JIS"))
-        subFkey(fnc起動(), 1)
+        subFkey(fnc起動("Xml担当者=1"), 1)
         Dim objCommDB As New clsCommDB.clsCommDB With {.mstrPATH = Application.StartupPath}
         Assert.True(objCommDB.pfc共通開始())
         Assert.Equal("00001", objCommDB.Xml初期設定.Xml担当者)
