@@ -136,6 +136,9 @@ Namespace FrmHINMOKU_Out
                 Next
             End Using
             MsgBox(mlstHINMOKU.Items.Count & " 件出力しました。")
+            '   Mono はメッセージの後にフォーカスを戻さないので、Esc で閉じられるように戻す
+            Me.Activate()
+            mlstHINMOKU.Focus()
         End Sub
 
 #End Region

@@ -72,6 +72,24 @@ Public Module 試験共通
                            End Sub)
     End Sub
 
+    '   ダイアログの中の ctl（入れ子も）から型 T の項目を探す
+    Public Function fnc項目(Of T As Control)(ByVal ctl As Control) As List(Of T)
+        Dim lst As New List(Of T)
+        For Each ctlChild As Control In ctl.Controls
+            If TypeOf ctlChild Is T Then
+                lst.Add(ctlChild)
+            End If
+            lst.AddRange(fnc項目(Of T)(ctlChild))
+        Next
+        Return lst
+    End Function
+
+    '   ダイアログのボタン（表示文字 strText）を押す（ダイアログの処理はタイマーの外で行う）
+    Public Sub subClick(ByVal frm As Form, ByVal strText As String)
+        Dim btn As Button = fnc項目(Of Button)(frm).First(Function(b) b.Text = strText)
+        frm.BeginInvoke(New MethodInvoker(Sub() btn.PerformClick()))
+    End Sub
+
     '   X のキー入力（人の操作と同じ経路）
     Public Sub subKey(ByVal strKey As String)
         Process.Start("xdotool", "key " & strKey).WaitForExit()
@@ -86,23 +104,24 @@ Public Module 試験共通
     End Sub
 
     Private Sub mtmrAnswer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrAnswer.Tick
-        Dim frm As Form
-        For Each frm In Application.OpenForms
+        Dim frmTop As Form = Nothing            '一番上のダイアログ
+        For Each frm As Form In Application.OpenForms
             If frm.Modal AndAlso frm.Visible Then
-                If frm.GetType.Name = "MessageBoxForm" Then
-                    mlstMsg.Add(frm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or _
-                                Reflection.BindingFlags.Instance).GetValue(frm))
-                    frm.DialogResult = mintAnswer
-                ElseIf mlstDialog.Count > 0 Then
-                    Try
-                        mlstDialog.Dequeue()(frm)
-                    Catch ex As Exception
-                        frm.DialogResult = DialogResult.Cancel
-                    End Try
-                End If
-                Exit For
+                frmTop = frm
             End If
         Next
+        If frmTop Is Nothing Then
+        ElseIf frmTop.GetType.Name = "MessageBoxForm" Then
+            mlstMsg.Add(frmTop.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or _
+                        Reflection.BindingFlags.Instance).GetValue(frmTop))
+            frmTop.DialogResult = mintAnswer
+        ElseIf mlstDialog.Count > 0 Then
+            Try
+                mlstDialog.Dequeue()(frmTop)
+            Catch ex As Exception
+                frmTop.DialogResult = DialogResult.Cancel
+            End Try
+        End If
     End Sub
 
     Public Function fncCtl(ByVal frm As Form, ByVal strName As String) As Control
