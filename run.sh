@@ -27,7 +27,8 @@ install() {
 db_start() {   # $1: database to create (and fill from db/schema.sql); $2 "fresh" drops it first
   mkdir -p "$PG/sock" && chown -R postgres "$PG"
   [ -f "$PG/data/PG_VERSION" ] || runuser -u postgres -- $PGBIN/initdb -D "$PG/data" -A trust -U postgres -E UTF8 >/dev/null || exit 1
-  if ! runuser -u postgres -- $PGBIN/pg_ctl -D "$PG/data" status >/dev/null; then
+  # a server that already answers on the port (this checkout's or another's) is used as it is
+  if ! $PGBIN/pg_isready -q -h 127.0.0.1 -p $PORT; then
     runuser -u postgres -- $PGBIN/pg_ctl -D "$PG/data" -l "$PG/log" -w \
       -o "-p $PORT -k $PG/sock -c listen_addresses=127.0.0.1" start >/dev/null || exit 1
     STARTED=1
