@@ -26,7 +26,7 @@ Namespace FrmHINMOKU_Out
         Public mblnOutFlag As Boolean
         Public mlngOutCD As Int64
 
-        Private mlstHINMOKU As New ListView
+        Private mlstHINMOKU As ListView = fncListView_Make("コード", "品目名", "グループ", "カナ", "売上部門")
         Private mbtn出力 As New Button
         Private Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
 
@@ -35,19 +35,10 @@ Namespace FrmHINMOKU_Out
 #Region "New / Load"
 
         Public Sub New()
-            Dim strCol As String
             Me.Text = "品目検索"
             Me.Size = New Size(720, 520)
             Me.KeyPreview = True
             Me.StartPosition = FormStartPosition.CenterParent
-            mlstHINMOKU.Dock = DockStyle.Fill
-            mlstHINMOKU.View = View.Details
-            mlstHINMOKU.FullRowSelect = True
-            mlstHINMOKU.MultiSelect = False
-            mlstHINMOKU.HideSelection = False
-            For Each strCol In New String() {"コード", "品目名", "グループ", "カナ", "売上部門"}
-                mlstHINMOKU.Columns.Add(strCol, 130)
-            Next
             mbtn出力.Text = "出力"
             mbtn出力.Dock = DockStyle.Bottom
             mbtn出力.Height = 36
@@ -67,23 +58,10 @@ Namespace FrmHINMOKU_Out
             If mintInMode = 1 Then
                 Me.Text = "品目出力"
             End If
-            mlstHINMOKU.Items.Clear()
-            Using cmd As NpgsqlCommand = fncDbCommand(mcnnMate, _
+            subListView_Read(mlstHINMOKU, fncDbCommand(mcnnMate, _
                     "SELECT cd, nm, grup, kana, ubumon FROM hinmoku WHERE kaisya = @p0" & _
                     " AND (NOT @p1 OR cd BETWEEN @p2 AND @p3) ORDER BY cd", _
-                    mintInKaisya, mblnInCond1_Flag, mlngInCond1_From, mlngInCond1_To)
-                Using rdr As NpgsqlDataReader = cmd.ExecuteReader()
-                    Do While rdr.Read()
-                        mlstHINMOKU.Items.Add(New ListViewItem(New String() {rdr(0).ToString, rdr(1).ToString, _
-                                              rdr(2).ToString, rdr(3).ToString, rdr(4).ToString}))
-                    Loop
-                End Using
-            End Using
-            If mlstHINMOKU.Items.Count > 0 Then
-                mlstHINMOKU.Items(0).Selected = True
-                mlstHINMOKU.Items(0).Focused = True
-            End If
-            Me.ActiveControl = mlstHINMOKU
+                    mintInKaisya, mblnInCond1_Flag, mlngInCond1_From, mlngInCond1_To))
             MyBase.OnLoad(e)
         End Sub
 

@@ -98,6 +98,45 @@ Namespace cls共通処理
 
 #End Region
 
+#Region "一覧（ListView）"
+
+        '   検索ダイアログの一覧（行選択、1行だけ）
+        Public Function fncListView_Make(ByVal ParamArray strCol() As String) As ListView
+            Dim lst As New ListView
+            lst.Dock = DockStyle.Fill
+            lst.View = View.Details
+            lst.FullRowSelect = True
+            lst.MultiSelect = False
+            lst.HideSelection = False
+            For Each strName As String In strCol
+                lst.Columns.Add(strName, IIf(lst.Columns.Count = 0, 100, 150))
+            Next
+            Return lst
+        End Function
+
+        '   コマンドの結果を一覧に入れ、先頭行を選ぶ
+        Public Sub subListView_Read(ByVal lst As ListView, ByVal cmd As NpgsqlCommand)
+            Dim intI As Int32
+            lst.Items.Clear()
+            Using rdr As NpgsqlDataReader = cmd.ExecuteReader()
+                Do While rdr.Read()
+                    Dim strCol(rdr.FieldCount - 1) As String
+                    For intI = 0 To rdr.FieldCount - 1
+                        strCol(intI) = rdr(intI).ToString
+                    Next
+                    lst.Items.Add(New ListViewItem(strCol))
+                Loop
+            End Using
+            cmd.Dispose()
+            If lst.Items.Count > 0 Then
+                lst.Items(0).Selected = True
+                lst.Items(0).Focused = True
+            End If
+            lst.FindForm().ActiveControl = lst
+        End Sub
+
+#End Region
+
 #Region "fncDbCommand"
 
         '***********************************************************************

@@ -31,7 +31,7 @@ Namespace cls共通処理
         Public mstrOutNM As String = ""
 
         Private mlblCond As New Label
-        Private mlstMaster As New ListView
+        Private mlstMaster As ListView = fncListView_Make("コード", "名称")
 
 #End Region
 
@@ -44,13 +44,6 @@ Namespace cls共通処理
             Me.KeyPreview = True
             Me.StartPosition = FormStartPosition.CenterParent
             mlblCond.Dock = DockStyle.Top
-            mlstMaster.Dock = DockStyle.Fill
-            mlstMaster.View = View.Details
-            mlstMaster.FullRowSelect = True
-            mlstMaster.MultiSelect = False
-            mlstMaster.HideSelection = False
-            mlstMaster.Columns.Add("コード", 100)
-            mlstMaster.Columns.Add("名称", 280)
             Me.Controls.Add(mlstMaster)
             Me.Controls.Add(mlblCond)
             AddHandler mlstMaster.DoubleClick, AddressOf subMaster_Select
@@ -86,23 +79,11 @@ Namespace cls共通処理
             End If
             mlblCond.Height = IIf(mlblCond.Text = "", 0, 25)
 
-            mlstMaster.Items.Clear()
-            Using cmd As NpgsqlCommand = fncDbCommand(mcnnMate, _
+            subListView_Read(mlstMaster, fncDbCommand(mcnnMate, _
                     "SELECT cd, nm FROM " & strTable & " WHERE kaisya = @p0" & _
                     " AND (NOT @p1 OR cd BETWEEN @p2 AND @p3) AND (NOT @p4 OR cd BETWEEN @p5 AND @p6) ORDER BY cd", _
                     mintInKaisya, mblnInCond1_Flag, mlngInCond1_From, mlngInCond1_To, _
-                    mblnInCond2_Flag, mlngInCond2_From, mlngInCond2_To)
-                Using rdr As NpgsqlDataReader = cmd.ExecuteReader()
-                    Do While rdr.Read()
-                        mlstMaster.Items.Add(rdr(0).ToString).SubItems.Add(rdr.GetString(1))
-                    Loop
-                End Using
-            End Using
-            If mlstMaster.Items.Count > 0 Then
-                mlstMaster.Items(0).Selected = True
-                mlstMaster.Items(0).Focused = True
-            End If
-            Me.ActiveControl = mlstMaster
+                    mblnInCond2_Flag, mlngInCond2_From, mlngInCond2_To))
         End Sub
 
 #End Region
