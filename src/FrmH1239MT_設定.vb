@@ -49,6 +49,10 @@ Public Class FrmH1239MT_設定
         cmb検索.SelectedIndex = IIf(gintIni検索 = 1, 1, 0)
     End Sub
 
+    Public Shadows Function ShowDialog() As DialogResult
+        Return fncShowDialog(Me)
+    End Function
+
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         gintIniメンテMode = cmbメンテMode.SelectedIndex
         gblnIni実行chk = chk実行チェック.Checked

@@ -1433,6 +1433,9 @@ Public Class frmH1239MT
             If DialogResult = System.Windows.Forms.DialogResult.No Then
                 '「いいえ」が選択された時
                 '終了処理
+                '   Mono はメッセージの後にフォーカスを戻さないので、元の項目に戻す
+                Me.Activate()
+                Me.ActiveControl.Focus()
                 Exit Sub
             End If
         End If

@@ -90,7 +90,9 @@ Public Class 品目Test
         mintAnswer = DialogResult.No
         subFkey(frm, 12)
         Assert.Equal("登録済み", fnc品目名(205))
-        subFkey(frm, 3)
+        subKey("F3")
+        subWait()
+        Assert.True(fncCtl(frm, "NnsTxtCD").Enabled)
         subFkey(frm, 1)
     End Sub
 
