@@ -393,6 +393,7 @@ Public Class frmH1239MT
 
         ElseIf e = F出力 Then
             mint処理区分 = 4
+            sub処理区分画面設定()
             sb検索ByCLASS_Out(1)
 
         ElseIf e = F検索 Then

@@ -35,6 +35,7 @@ Public Class 出力Test
         mlstDialog.Enqueue(Sub(frmOut) subKey("Escape"))
         subFkey(frm, 9)
         subWait(3000)
+        Assert.Equal("印字", fncCtl(frm, "lbl処理区分").Text)
         Assert.Equal(New String() {"3 件出力しました。"}, mlstMsg.ToArray)
         Assert.Equal(New String() {"21,りんご,1,ﾘﾝｺﾞ,1", "22,みかん,1,ﾐｶﾝ,2", "23,ぶどう,2,ﾌﾞﾄﾞｳ,3"}, _
                      File.ReadAllLines(strFile, System.Text.Encoding.GetEncoding("Shift_JIS")))
