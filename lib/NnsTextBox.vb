@@ -65,9 +65,9 @@ Namespace NnsTextBox
 
 #Region "出る時の検証"
 
-        '   検証は LostFocus を受ける画面の処理より先に行う
+        '   検証は LostFocus を受ける画面の処理より先に行う（閉じて破棄中の画面では行わない）
         Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
-            If NnsExitCheck Then
+            If NnsExitCheck AndAlso Not Me.FindForm.Disposing Then
                 If Shift_JIS.GetByteCount(Me.Text) > NnsMaxByte _
                     OrElse (IsNumeric(Me.Text) AndAlso (CDec(Me.Text) < NnsMinValue Or CDec(Me.Text) > NnsMaxValue)) Then
                     NnsErrValue = True

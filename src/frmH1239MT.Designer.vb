@@ -106,7 +106,7 @@ Partial Class frmH1239MT
         Me.NnsTxtCD.NnsExitCheck = True
         Me.NnsTxtCD.NnsFormat = ""
         Me.NnsTxtCD.NnsMaxByte = 4
-        Me.NnsTxtCD.NnsMaxValue = New Decimal(New Integer() {999, 0, 0, 0})
+        Me.NnsTxtCD.NnsMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
         Me.NnsTxtCD.NnsMinValue = New Decimal(New Integer() {1, 0, 0, 0})
         Me.NnsTxtCD.NnsMode = NnsTextBox.NnsTextBox.USE_MODE.CElF
         Me.NnsTxtCD.NnsMsg = "入力は 1 ～ 9999 です。"

@@ -174,15 +174,18 @@ Public Class frmH1239MT
         '   開始処理
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = Application.StartupPath
+        '   開始・DB接続に失敗した時は画面を破棄して終了する（FormClosed の設定書き戻しは通らない）
         If gobjCommDB.pfc共通開始() = False Then
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
-            Exit Sub
+            Me.Dispose()
+            End
         End If
 
         'DB Open
         If gobjCommDB.pfcDBOpen() = False Then
             MsgBox("データベースに接続できませんでした。強制終了いたします。")
-            Exit Sub
+            Me.Dispose()
+            End
         End If
 
         'DB接続先を渡す

@@ -14,7 +14,7 @@ Public Module 試験共通
     Private WithEvents mtmrAnswer As New Timer With {.Interval = 200}
 
     Public ReadOnly mstr設定File As String = Application.StartupPath & "\INI\初期設定.xml"
-    Private Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
+    Public Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
     Private mstr設定Org As String
 
     '   プログラムを起動して Shown まで進める。設定は元の設定に str設定（"Xml担当者=0;..."）を
@@ -40,6 +40,7 @@ Public Module 試験共通
             gobjBUMON = New cls共通処理.clsBUMON
         End If
         mlstMsg.Clear()
+        NnsTextBox.NnsTextBox.NnsErrValueSh = False     'プログラムの起動と同じく、前の画面のエラーは持ち越さない
         mintAnswer = DialogResult.Yes
         mtmrAnswer.Start()
         Dim frm As New frmH1239MT

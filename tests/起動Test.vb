@@ -32,6 +32,21 @@ Public Class 起動Test
     End Sub
 
     <Fact>
+    Public Sub データベースに接続できない時はメッセージの後に画面を出さず終了する()
+        Dim strOrg As String = File.ReadAllText(mstr設定File, Shift_JIS)
+        File.WriteAllText(mstr設定File, strOrg.Replace("Database=", "Database=none_"), Shift_JIS)
+        Try
+            Dim prc As Process = Process.Start("mono", """" & Application.StartupPath & "/H1239MT.exe""")
+            Process.Start("xdotool", "search --sync --onlyvisible --name ^H1239MT$").WaitForExit(30000)
+            subKey("Return")
+            Assert.True(prc.WaitForExit(20000))
+            Assert.Equal(0, prc.ExitCode)
+        Finally
+            File.WriteAllText(mstr設定File, strOrg, Shift_JIS)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Fキーは使用可の時だけ押せてShift中は13から24になる()
         Dim fp As New cntFkeyPanel.cntFkeyPanel
         Dim lstKey As New List(Of Int32)
@@ -52,7 +67,7 @@ Public Class 起動Test
         Dim frm As frmH1239MT = fnc起動()
         Dim txtNM As NnsTextBox.NnsTextBox = fncCtl(frm, "NnsTxtNM")
         Dim txtCD As NnsTextBox.NnsTextBox = fncCtl(frm, "NnsTxtCD")
-        subInput(frm, "NnsTxtCD", "1000")
+        subInput(frm, "NnsTxtCD", "0")
         Assert.Equal(New String() {"入力は 1 ～ 9999 です。"}, mlstMsg.ToArray)
         Assert.True(txtCD.NnsErrValue And NnsTextBox.NnsTextBox.NnsErrValueSh)
         Assert.Equal("フリー", fncCtl(frm, "lbl処理区分").Text)
@@ -65,7 +80,10 @@ Public Class 起動Test
         subInput(frm, "NnsTxtNM", "品目名十文字ちょうど")
         Assert.False(txtNM.NnsErrValue)
         subFkey(frm, 3)
+        subInput(frm, "NnsTxtCD", "0")
         subFkey(frm, 1)
+        Assert.True(frm.IsDisposed)
+        Assert.Equal(3, mlstMsg.Count)
     End Sub
 
 End Class
