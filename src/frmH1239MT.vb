@@ -468,15 +468,15 @@ Public Class frmH1239MT
     End Sub
 
     Private Sub sb検索ByCLASS_Out(ByVal intMode As Int32)
-        Dim intMという As Integer
+        Dim intマスタ As Integer
         Dim i As Int32
 
         Dim Frm As New FrmHINMOKU_Out.mFrmHINMOKU_OUT
-        intMという = 23
+        intマスタ = 23
         With Frm
             .mcnnMate = gobjCommDB.mcnnMate
             .mintInMode = intMode
-            .mintInMaster = intMという
+            .mintInMaster = intマスタ
             ' Entries 1 to 6 are set; index 0 is not used.
             For i = 1 To MAX_項目         '   mblnIn有効()配列は1から使用。　0は使わない(しきたり)
                 .mblnIn有効(i) = True
@@ -1161,28 +1161,28 @@ Public Class frmH1239MT
         With mudt項目Data(0)
             .mintHome = 14
         End With
-        Dim Buttan() As String
+        Dim strData() As String
         Dim intI As Int32
 
-        Buttan = Split(mXml画面定義.XmlCD, ",")
+        strData = Split(mXml画面定義.XmlCD, ",")
         intI = 1
-        Call sub各項目定義変換処理(Buttan, intI)
+        Call sub各項目定義変換処理(strData, intI)
 
-        Buttan = Split(mXml画面定義.XmlNM, ",")
+        strData = Split(mXml画面定義.XmlNM, ",")
         intI = 2
-        Call sub各項目定義変換処理(Buttan, intI)
+        Call sub各項目定義変換処理(strData, intI)
 
-        Buttan = Split(mXml画面定義.XmlGRUP, ",")
+        strData = Split(mXml画面定義.XmlGRUP, ",")
         intI = 3
-        Call sub各項目定義変換処理(Buttan, intI)
+        Call sub各項目定義変換処理(strData, intI)
 
-        Buttan = Split(mXml画面定義.XmlKANA, ",")
+        strData = Split(mXml画面定義.XmlKANA, ",")
         intI = 4
-        Call sub各項目定義変換処理(Buttan, intI)
+        Call sub各項目定義変換処理(strData, intI)
 
-        Buttan = Split(mXml画面定義.XmlUBUMON, ",")
+        strData = Split(mXml画面定義.XmlUBUMON, ",")
         intI = 5
-        Call sub各項目定義変換処理(Buttan, intI)
+        Call sub各項目定義変換処理(strData, intI)
 
     End Sub
 
