@@ -379,23 +379,23 @@ Public Class frmH1239MT
             sub画面初期化()
 
         ElseIf e = Fフリー Then
-            mint処理区分 = 0
+            mint処理区分 = フリー
             sub処理区分画面設定()
 
         ElseIf e = F新規 Then
-            mint処理区分 = 1
+            mint処理区分 = 新規
             sub処理区分画面設定()
 
         ElseIf e = F変更 Then
-            mint処理区分 = 2
+            mint処理区分 = 変更
             sub処理区分画面設定()
 
         ElseIf e = F削除 Then
-            mint処理区分 = 3
+            mint処理区分 = 削除
             sub処理区分画面設定()
 
         ElseIf e = F出力 Then
-            mint処理区分 = 4
+            mint処理区分 = 出力
             sub処理区分画面設定()
             sb検索ByCLASS_Out(1)
 
@@ -841,7 +841,7 @@ Public Class frmH1239MT
             ' Free mode turns into change mode once an existing item is found. In new mode an
             ' existing code is rejected in the Else branch and the fields are cleared.
             If mint処理区分 = フリー Then
-                mint処理区分 = 2                    '    変更へ
+                mint処理区分 = 変更                    '    変更へ
             End If
 
             sub処理区分画面設定()
