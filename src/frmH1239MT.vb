@@ -1218,11 +1218,8 @@ Public Class frmH1239MT
             '       Homeｷｰ　ｶｰｿﾙ制御
             .mintHome = strData(10)
             '両画面システム                        '   
-            .mstrNewSet = strData(F検索)  ' NewSet"マスターData"    clsMain  項目Data()の値である 
-            ' Index F検索 (11) and F実行 (12) are used here as plain field positions 11 and 12 of the
-            ' definition list. Renumbering those key constants would change which fields land in
-            ' NewSet and Memo1.
-            .mstrMemo1 = strData(F実行)
+            .mstrNewSet = strData(11)  ' NewSet"マスターData"    clsMain  項目Data()の値である 
+            .mstrMemo1 = strData(12)
             .mstrMemo2 = strData(13)
         End With
 
