@@ -1626,17 +1626,13 @@ Public Class frmH1239MT
     '***********************************************************************
     Private Function fnc削除処理() As Boolean
 
-        Dim DelKeyData As Integer
-
-        DelKeyData = mintCD
-
         gobjCLASS.mlngTANTO = glngIni担当者
 
         gobjCLASS.subクラス_Clear_All()
 
         With gobjCLASS.mudtCLASS(0)
             .mintKAISYA = gintIni会社
-            .mintCD = DelKeyData
+            .mintCD = mintCD
             .mstrPGMID = gstrPGMID
         End With
 
