@@ -728,9 +728,7 @@ Public Class frmH1239MT
 
     '---------- ----------
     Private Sub subMAIN()
-        Dim ERR_OK As Boolean
-        ERR_OK = True
-        suCLASS_Get(ERR_OK)
+        suCLASS_Get(True)
     End Sub
 
     Private Sub suCLASS_Get(ByVal ERR_OK As Boolean)
